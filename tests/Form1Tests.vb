@@ -12,24 +12,24 @@ Public Class Form1Tests
         Return form
     End Function
 
-    ' Clicks a button and returns the text of the message box it opened, closing that box.
+    Private Shared text As String
+
+    ' Reads the text of the open message box and closes it.
+    Private Shared Sub CloseMessageBox(ByVal sender As Object, ByVal e As EventArgs)
+        For Each open As Form In Application.OpenForms
+            Dim field = open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            If field IsNot Nothing Then text = field.GetValue(open) : open.Close() : Exit Sub
+        Next
+    End Sub
+
+    ' Clicks a button and returns the text of the message box it opened.
     Private Shared Function Click(ByVal form As Form1, ByVal name As String) As String
-        Dim text As String = Nothing
-        Dim timer As New Timer
-        timer.Interval = 50
-        AddHandler timer.Tick, Sub()
-                                   For Each open As Form In Application.OpenForms
-                                       Dim field = open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                       If field IsNot Nothing Then
-                                           text = field.GetValue(open)
-                                           open.Close()
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, AddressOf CloseMessageBox
+        text = Nothing
         timer.Start()
         CType(form.Controls(name), Button).PerformClick()
-        timer.Stop()
+        timer.Dispose()
         Return text
     End Function
 

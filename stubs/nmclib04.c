@@ -7,7 +7,7 @@
 
 struct module {
     unsigned char type, param[5], outputs, enabled, moving, status, speed, acc;
-    int pos, target, goal, readpos;
+    int pos, target, readpos;
 };
 
 static struct module modules[256];
@@ -45,10 +45,10 @@ static int exchange(unsigned char addr)
     int left;
     if (!m) return 0;
     if (m->moving) {
-        left = m->goal - m->pos;
+        left = m->target - m->pos;
         if (abs(left) > m->speed) left = left > 0 ? m->speed : -m->speed;
         m->pos += left;
-        m->moving = m->pos != m->goal;
+        m->moving = m->pos != m->target;
     }
     m->status = m->moving;
     return 1;
@@ -117,7 +117,7 @@ int StepLoadTraj(unsigned char addr, unsigned char mode, int pos,
     if (mode & 0x01) m->target = pos;
     if (mode & 0x02) m->speed = speed;
     if (mode & 0x04) m->acc = acc;
-    if (mode & 0x80) { m->goal = m->target; m->moving = m->enabled; }
+    if (mode & 0x80) m->moving = m->enabled;
     return 1;
 }
 

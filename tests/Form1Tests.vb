@@ -3,7 +3,6 @@ Option Explicit On
 ' Drives Form1 as the program shows it, against the stand-in network of stubs/.
 Public Class Form1Tests
 
-    Private Declare Function NmcInit Lib "nmclib04.dll" (ByVal portname As String, ByVal baudrate As Integer) As Integer
     Private Declare Function NmcGetModType Lib "nmclib04.dll" (ByVal addr As Byte) As Byte
 
     Private Shared Function Shown() As Form1
@@ -102,15 +101,13 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ExitShutsTheNetworkDownOnlyAfterInitializeFoundAModule()
-        Dim form = Shown()
-        NmcInit("COM1:", 19200)
-        Click(form, "ExitButton")
-        Assert.True(form.IsDisposed)
+        Dim found = Shown(), other = Shown()
+        Click(found, "InitButton")
+        Click(other, "ExitButton")
+        Assert.True(other.IsDisposed)
         Assert.Equal(3, NmcGetModType(1))
-        form = Shown()
-        Click(form, "InitButton")
-        Click(form, "ExitButton")
-        Assert.True(form.IsDisposed)
+        Click(found, "ExitButton")
+        Assert.True(found.IsDisposed)
         Assert.Equal(0, NmcGetModType(1))
     End Sub
 

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On 
 ' Calls of the NMC driver DLL, nmclib04.dll, used by Form1.
-Module NMCDefines
+Public Module NMCDefines
 
     'Network calls
     Public Declare Function NmcInit Lib "nmclib04.dll" (ByVal portname As String, ByVal baudrate As Integer) As Integer

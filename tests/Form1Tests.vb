@@ -3,8 +3,6 @@ Option Explicit On
 ' Drives Form1 as the program shows it, against the stand-in network of stubs/.
 Public Class Form1Tests
 
-    Private Declare Function NmcGetModType Lib "nmclib04.dll" (ByVal addr As Byte) As Byte
-
     Private Shared Function Shown() As Form1
         Dim form As New Form1
         form.Show()
@@ -105,10 +103,10 @@ Public Class Form1Tests
         Click(found, "InitButton")
         Click(other, "ExitButton")
         Assert.True(other.IsDisposed)
-        Assert.Equal(3, NmcGetModType(1))
+        Assert.Equal(3, NMCDefines.NmcGetModType(1))
         Click(found, "ExitButton")
         Assert.True(found.IsDisposed)
-        Assert.Equal(0, NmcGetModType(1))
+        Assert.Equal(0, NMCDefines.NmcGetModType(1))
     End Sub
 
 End Class
